@@ -1,0 +1,192 @@
+Imports System.IO
+Module Module1
+    Public MiMa As String
+    Public PPa As ListView.SelectedListViewItemCollection
+    Public CuoWu() As String
+
+
+    Public Function JiaM(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
+        Dim ZiNn As Long
+        For i As Integer = 1 To Len(PasW)
+            ZiNn += Asc(Mid(PasW, i, 1))
+        Next
+        Do While ZiNn >= 10
+            ZiNn -= 9
+        Loop
+        If ZiNn < 5 Then
+            Return JiaM1(WenJ, Di, PasW)
+        Else
+            Return JiaM2(WenJ, Di, PasW)
+        End If
+    End Function
+
+    Public Function JieM(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
+        Dim ZiNn As Long
+        For i As Integer = 1 To Len(PasW)
+            ZiNn += Asc(Mid(PasW, i, 1))
+        Next
+        Do While ZiNn >= 10
+            ZiNn -= 9
+        Loop
+        If ZiNn < 5 Then
+            Return JieM1(WenJ, Di, PasW)
+        Else
+            Return JieM2(WenJ, Di, PasW)
+        End If
+    End Function
+    Public Function JiaM1(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
+
+        On Error GoTo Lwr
+        JiaM1 = 1
+        Dim Ser() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
+        For i As Integer = 0 To Ser.Count - 1
+            Ser(i) = Ser(i) * 2
+            If Ser(i) > 255 Then Ser(i) = CType(Ser(i) - 255, Byte)
+        Next
+        Dim DuR0() As Byte
+        DuR0 = File.ReadAllBytes(WenJ)
+        Dim WenJ1 As FileStream
+        If Dir(Di) = Nothing Then
+            WenJ1 = File.Create(Di)
+        Else
+            WenJ1 = File.OpenWrite(Di)
+        End If
+
+        Dim j As Long
+        Dim XourCunFu As Long
+        For i As Integer = 0 To DuR0.Length - 1
+            XourCunFu = DuR0(i) + Ser(j)
+            If XourCunFu > 255 Then XourCunFu = XourCunFu - 256
+            WenJ1.WriteByte(CType(XourCunFu, Byte))
+            If j = Ser.Length - 1 Then
+                j = 0
+            Else
+                j += 1
+
+            End If
+        Next
+        ReDim DuR0(0 To 0)
+        WenJ1.Close()
+        Exit Function
+Lwr:    '如果出现错误
+        JiaM1 = 0
+        If WenJ1 Is Nothing = False Then WenJ1.Close()
+        Exit Function
+    End Function
+
+    Public Function JieM1(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
+        On Error GoTo Lwr
+        Dim XourGy1 As Long
+
+        JieM1 = 1
+        Dim Ser() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
+        For i As Integer = 0 To Ser.Count - 1
+            Ser(i) = Ser(i) * 2
+            If Ser(i) > 255 Then Ser(i) = CType(Ser(i) - 255, Byte)
+        Next
+        Dim DuR0() As Byte
+        DuR0 = File.ReadAllBytes(WenJ)
+        Dim WenJ1 As FileStream
+        If Dir(Di) = Nothing Then
+            WenJ1 = File.Create(Di)
+        Else
+            WenJ1 = File.OpenWrite(Di)
+        End If
+
+        Dim J As Long
+        For i As Integer = 0 To DuR0.Length - 1
+            XourGy1 = DuR0(i) - Ser(J)
+            If XourGy1 < 0 Then XourGy1 = XourGy1 + 256
+            WenJ1.WriteByte(CType(XourGy1, Byte))
+            If J = Ser.Length - 1 Then
+                J = 0
+            Else
+                J += 1
+
+            End If
+        Next
+        ReDim DuR0(0 To 0)
+        WenJ1.Close()
+        Exit Function
+Lwr:    '如果出现错误
+        JieM1 = 0
+        If WenJ1 Is Nothing = False Then WenJ1.Close()
+        Exit Function
+    End Function
+
+
+    Public Function JiaM2(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
+        On Error GoTo Lwr
+        Dim XourCunFu As Long
+        JiaM2 = 1
+        Dim Ser(Len(PasW) - 1) As Byte
+        For i As Integer = 1 To Len(PasW)
+            Ser(i - 1) = CType(Asc(Mid(PasW, i)), Byte)
+        Next
+        Dim DuR0() As Byte
+        DuR0 = File.ReadAllBytes(WenJ)
+        Dim WenJ1 As FileStream
+        If Dir(Di) = Nothing Then
+            WenJ1 = File.Create(Di)
+        Else
+            WenJ1 = File.OpenWrite(Di)
+        End If
+
+        Dim J As Long
+        For i As Integer = 0 To DuR0.Length - 1
+            XourCunFu = DuR0(i) + Ser(J)
+            If XourCunFu > 255 Then XourCunFu = XourCunFu - 256
+            WenJ1.WriteByte(CType(XourCunFu, Byte))
+            If J = Ser.Length - 1 Then
+                J = 0
+            Else
+                J += 1
+
+            End If
+        Next
+        ReDim DuR0(0 To 0)
+        WenJ1.Close()
+        Exit Function
+Lwr:    '如果出现错误
+        JiaM2 = 0
+        If WenJ1 Is Nothing = False Then WenJ1.Close()
+        Exit Function
+    End Function
+    Public Function JieM2(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
+        On Error GoTo Lwr
+        Dim XourGy1 As Long
+        Dim J As Long = 0
+        JieM2 = 1
+        Dim Ser(Len(PasW) - 1) As Byte
+        For i As Integer = 1 To Len(PasW)
+            Ser(i - 1) = CType(Asc(Mid(PasW, i)), Byte)
+        Next
+        Dim DuR0() As Byte
+        Dim WenJ1 As FileStream
+        DuR0 = File.ReadAllBytes(WenJ)
+        If Dir(Di) = Nothing Then
+            WenJ1 = File.Create(Di)
+        Else
+            WenJ1 = File.OpenWrite(Di)
+        End If
+
+        For i As Integer = 0 To DuR0.Length - 1
+            XourGy1 = DuR0(i) - Ser(J)
+            If XourGy1 < 0 Then XourGy1 = XourGy1 + 256
+            WenJ1.WriteByte(CType(XourGy1, Byte))
+            If J = Ser.Length - 1 Then
+                J = 0
+            Else
+                J += 1
+            End If
+        Next
+        ReDim DuR0(0 To 0)
+        WenJ1.Close()
+        Exit Function
+Lwr:    '如果出现错误
+        JieM2 = 0
+        If WenJ1 Is Nothing = False Then WenJ1.Close()
+        Exit Function
+    End Function
+
+End Module
