@@ -10,7 +10,7 @@ Public Class AddF
         Dim s() As String = Openf.FileNames
         Dim n As ListViewItem
         For i = 0 To s.Count - 1
-            n = ListView1.Items.Add(s(i))
+            n = ListView1.Items.Add(Replace(s(i), "/", "\"))
             n.SubItems.Add("文件")
             n.SubItems.Add("未导入")
             n.SubItems.Add("未删除")
@@ -24,7 +24,7 @@ Public Class AddF
         ' An empty path means the dialog was cancelled, so nothing is added.
         If Fold1.SelectedPath <> Nothing Then
             Dim n As ListViewItem
-            n = ListView1.Items.Add(Fold1.SelectedPath)
+            n = ListView1.Items.Add(Replace(Fold1.SelectedPath, "/", "\"))
             n.SubItems.Add("文件夹")
             n.SubItems.Add("未导入")
             n.SubItems.Add("未删除")
@@ -102,6 +102,9 @@ Z:
 
             ElseIf LL(Jia).SubItems(1).Text = "文件夹" Then
                 Plwj = FilesTree2(LL(Jia).Text, False)
+                For zj = 0 To Plwj.Count - 1
+                    Plwj(zj) = Replace(Plwj(zj), "/", "\")
+                Next
                 For zj = 0 To Plwj.Count - 1
 Y1:
                     ' Keeps the part of the file path from the folder's own name onward, so the
@@ -186,7 +189,7 @@ Y2:
     Private Function CheC(ByVal Lu As String) As Boolean
         Dim fuhe As Boolean = True
         ' A path counts as taken only on an exact, case-sensitive match in WenJian.
-        If Array.IndexOf(WenJian, Lu) <> -1 Then
+        If WenJian IsNot Nothing AndAlso Array.IndexOf(WenJian, Lu) <> -1 Then
             fuhe = False
         End If
         Return fuhe

@@ -123,7 +123,7 @@ RR:
     End Sub
     '路径是否位于程序目录内
     Private Function InBase(ByVal Rel As String) As Boolean
-        Dim Ba As String = GetFullPath(Application.StartupPath).TrimEnd("\"c) + "\"
+        Dim Ba As String = GetFullPath(Application.StartupPath + "\")
         Dim Fu As String = GetFullPath(Application.StartupPath + "\" + Rel)
         Return Fu.StartsWith(Ba, StringComparison.OrdinalIgnoreCase)
     End Function

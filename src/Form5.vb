@@ -60,13 +60,13 @@ Public Class Form5
             Next
             Wok.Close()
             Wr.Close()
+            If KonShu(WenFan) = False Then
+                Wenj = Split(WenFan(IndF), "\")
+                Mo = CInt(Wenj(0)) + CInt(Wenj(1))
+            End If
+            IO.File.Delete(Application.StartupPath & "\WenJian.SL")
+            IO.File.Move(Application.StartupPath & "\Wait.SL", Application.StartupPath & "\WenJian.SL")
         End If
-        If KonShu(WenFan) = False Then
-            Wenj = Split(WenFan(IndF), "\")
-            Mo = CInt(Wenj(0)) + CInt(Wenj(1))
-        End If
-        IO.File.Delete(Application.StartupPath & "\WenJian.SL")
-        IO.File.Move(Application.StartupPath & "\Wait.SL", Application.StartupPath & "\WenJian.SL")
         Call Module3.FenWen(Application.StartupPath & "\WenJian.SL")
         MsgBox("文件压缩完成。", MsgBoxStyle.Information, "完成")
         Call Me.Fin()

@@ -21,6 +21,7 @@ Module Module3
         Dim FF() As String
         Dim DD() As String
         Dim i As Integer
+        Dim Wen() As String '每次遍历都从空列表开始
         FF = Directory.GetFiles(P)
         If Wen Is Nothing Then
             Wen = FF
@@ -44,7 +45,7 @@ Module Module3
         End If
 
         For i = 0 To (DD.Count - 1)
-            FilesTree2(DD(i), False)
+            Wen = HeShu(Wen, FilesTree2(DD(i), False))
         Next i
         Return Wen
     End Function
@@ -294,6 +295,7 @@ ErrorPort:
             For i = 0 To ThH.Count - 1
                 If i <> CInt(TN(2)) Then
                     TH2(J) = ThH(i)
+                    J += 1
                 End If
             Next i
             ThH = TH2
@@ -309,6 +311,7 @@ n:
             For i = 0 To ThH.Count - 1
                 If i <> CInt(TN(2)) Then
                     TH2(J) = ThH(i)
+                    J += 1
                 End If
             Next i
             ThH = TH2
@@ -362,6 +365,10 @@ n:
         DD(0) = Lu
         WenJian = HeShu(WenJian, DD) '得到文件名
         Mo = Q.Position
+        If Q.ReadByte <> -1 Then
+            Q.Position -= 1
+            Q.WriteByte(0)
+        End If
         Q.Close()
     End Sub
 
@@ -417,6 +424,7 @@ n:
                 WenFan(Wen) = (Q.Position) & "\" & SD.Count
                 Mo = Q.Position + SD.Count
                 Q.Write(SD, 0, SD.Count)
+                Q.WriteByte(0)
             End If
         End If
         Q.Close()
@@ -489,6 +497,10 @@ n:
                 WenFan(Wen) = (Q.Position) & "\" & M.Count
                 Mo = (Q.Position + M.Count)
                 Q.Write(M, 0, M.Count)
+                If Q.ReadByte <> -1 Then
+                    Q.Position -= 1
+                    Q.WriteByte(0)
+                End If
             End If
         End If
         Q.Close()
@@ -516,6 +528,7 @@ n:
             Next i
             Array.Sort(MOD2)
             Mo = MOD2(MOD2.Count - 1)
+            If Mo < 4 Then Mo = 4 '已全部删除
         End If
     End Sub
 
