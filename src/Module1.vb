@@ -55,7 +55,7 @@ Module Module1
         Dim j As Long
         Dim XourCunFu As Long
         For i As Integer = 0 To DuR0.Length - 1
-            XourCunFu = DuR0(i) + Ser(j)
+            XourCunFu = CLng(DuR0(i)) + Ser(j)
             If XourCunFu > 255 Then XourCunFu = XourCunFu - 256
             WenJ1.WriteByte(CType(XourCunFu, Byte))
             If j = Ser.Length - 1 Then
@@ -95,7 +95,7 @@ Lwr:    '如果出现错误
 
         Dim J As Long
         For i As Integer = 0 To DuR0.Length - 1
-            XourGy1 = DuR0(i) - Ser(J)
+            XourGy1 = CLng(DuR0(i)) - Ser(J)
             If XourGy1 < 0 Then XourGy1 = XourGy1 + 256
             WenJ1.WriteByte(CType(XourGy1, Byte))
             If J = Ser.Length - 1 Then
@@ -134,7 +134,7 @@ Lwr:    '如果出现错误
 
         Dim J As Long
         For i As Integer = 0 To DuR0.Length - 1
-            XourCunFu = DuR0(i) + Ser(J)
+            XourCunFu = CLng(DuR0(i)) + Ser(J)
             If XourCunFu > 255 Then XourCunFu = XourCunFu - 256
             WenJ1.WriteByte(CType(XourCunFu, Byte))
             If J = Ser.Length - 1 Then
@@ -171,7 +171,7 @@ Lwr:    '如果出现错误
         End If
 
         For i As Integer = 0 To DuR0.Length - 1
-            XourGy1 = DuR0(i) - Ser(J)
+            XourGy1 = CLng(DuR0(i)) - Ser(J)
             If XourGy1 < 0 Then XourGy1 = XourGy1 + 256
             WenJ1.WriteByte(CType(XourGy1, Byte))
             If J = Ser.Length - 1 Then

@@ -295,7 +295,6 @@ ErrorPort:
             For i = 0 To ThH.Count - 1
                 If i <> CInt(TN(2)) Then
                     TH2(J) = ThH(i)
-                    J += 1
                 End If
             Next i
             ThH = TH2
@@ -311,7 +310,6 @@ n:
             For i = 0 To ThH.Count - 1
                 If i <> CInt(TN(2)) Then
                     TH2(J) = ThH(i)
-                    J += 1
                 End If
             Next i
             ThH = TH2
