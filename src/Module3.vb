@@ -11,7 +11,6 @@ Module Module3
                     ByVal minimumWorkingSetSize As Integer, _
                     ByVal maximumWorkingSetSize As Integer) As Integer
 
-    Private Wen As String()
     Private Th As Thread = Nothing
     Public WI As Integer(), WenFan, WenJian As String(), Mo As Integer, ThH() As Thread
     Delegate Sub SetTextCallback(ByVal text As String)
