@@ -92,6 +92,7 @@ Z:
                                         GoTo Z
                                 End Select
                             End Try
+                            LL(Jia).Text = ls1
                             GoTo X
                         Else
                             MsgBox("文件：" & (LL(Jia).Text) & " 与现有文件名重复！", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "加密错误")

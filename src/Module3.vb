@@ -260,9 +260,9 @@ ErrorPort:
         Else
             V(2) = ThH.Count
         End If
-        Th.Start(V)
         Th.Name = Ind
         ThH = HeT(ThH, Th)
+        Th.Start(V)
     End Sub
 
     Private Sub ChuCun(ByVal TN() As String)
@@ -292,8 +292,9 @@ ErrorPort:
             Dim TH2(ThH.Count - 2) As Thread
             Dim i As Integer
             For i = 0 To ThH.Count - 1
-                If i <> CInt(TN(2)) Then
+                If ThH(i) IsNot Thread.CurrentThread Then
                     TH2(J) = ThH(i)
+                    J += 1
                 End If
             Next i
             ThH = TH2
@@ -307,8 +308,9 @@ n:
             Dim TH2(ThH.Count - 2) As Thread
             Dim i As Integer
             For i = 0 To ThH.Count - 1
-                If i <> CInt(TN(2)) Then
+                If ThH(i) IsNot Thread.CurrentThread Then
                     TH2(J) = ThH(i)
+                    J += 1
                 End If
             Next i
             ThH = TH2

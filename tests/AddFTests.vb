@@ -1,4 +1,4 @@
-'AddF：导入文件夹
+'AddF：导入文件夹、重名的文件
 Public Class AddFTests
 
     <Fact>
@@ -13,5 +13,15 @@ Public Class AddFTests
         DaoRu("\", Mu & "/d3")
         Assert.Equal(2, JiLu().Length) '只有两次“导入完成”，没有重名提示
         JianCha(DuHui(), "\d1\y.txt", "y", "\d1\sub\x.txt", "x", "\d2\z.txt", "z", "\d3\w.txt", "w")
+    End Sub
+
+    <Fact>
+    Public Sub 重名文件按输入的新名称导入()
+        XinDangAn()
+        DaoRu("\d\", XieWenJian(LinShiMu(), "a.txt", "a one"))
+        HuiDa.Enqueue("a2.txt")
+        DaoRu("\d\", XieWenJian(LinShiMu(), "a.txt", "a two"))
+        Assert.Equal("加密错误|a2.txt", JiLu()(1))
+        JianCha(DuHui(), "\d\a.txt", "a one", "\d\a2.txt", "a two")
     End Sub
 End Class

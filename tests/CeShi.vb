@@ -3,6 +3,7 @@
 
 Module CeShi
     Friend XiaoXi As New List(Of String) '已关闭的对话框："标题|内容"
+    Friend HuiDa As New Queue(Of String) '依次填进 InputBox 并按“确定”的回答
     Private JianShi As Threading.Thread
 
     Friend ReadOnly Property DangAn As String
@@ -11,10 +12,11 @@ Module CeShi
         End Get
     End Property
 
-    '清空记录；第一次调用时启动后台线程，关闭 Windows 窗体库自己的窗体（消息框、InputBox）
+    '清空记录；第一次调用时启动后台线程，关闭 Windows 窗体库自己的窗体（消息框、InputBox），InputBox 有回答时填上并确定
     Friend Sub KaiShiJianShi()
         SyncLock XiaoXi
             XiaoXi.Clear()
+            HuiDa.Clear()
         End SyncLock
         If JianShi IsNot Nothing Then Exit Sub
         JianShi = New Threading.Thread(AddressOf GuanBi)
@@ -35,10 +37,19 @@ Module CeShi
             End Try
             For Each F As Form In L
                 If F.GetType().Assembly Is GetType(Form).Assembly AndAlso F.Visible Then
+                    Dim Da As String = Nothing
                     SyncLock XiaoXi
-                        XiaoXi.Add(F.Text & "|" & If(F.GetType().Name = "MessageBoxForm", Zi.GetValue(F), ""))
+                        If F.GetType() Is GetType(Form) AndAlso HuiDa.Count > 0 Then Da = HuiDa.Dequeue()
+                        XiaoXi.Add(F.Text & "|" & If(F.GetType().Name = "MessageBoxForm", Zi.GetValue(F), Da))
                     End SyncLock
-                    F.Invoke(New MethodInvoker(AddressOf F.Close))
+                    If Da Is Nothing Then
+                        F.Invoke(New MethodInvoker(AddressOf F.Close))
+                    Else
+                        F.Invoke(New MethodInvoker(Sub()
+                                                       F.Controls.OfType(Of TextBox)().First().Text = Da
+                                                       F.AcceptButton.PerformClick()
+                                                   End Sub))
+                    End If
                 End If
             Next
         Loop

@@ -6,6 +6,16 @@ Public Class Explorer1Tests
         Return E.ListView.Items.Cast(Of ListViewItem)().Select(Function(n) n.Text & "|" & n.SubItems(1).Text).ToArray()
     End Function
 
+    Private Sub XuanZhong(ByVal E As Explorer1, ByVal Ming As String)
+        E.ListView.Items.Cast(Of ListViewItem)().First(Function(n) n.Text = Ming).Selected = True
+    End Sub
+
+    '如同在窗口里双击这一项
+    Private Sub ShuangJi(ByVal E As Explorer1, ByVal Ming As String)
+        XuanZhong(E, Ming)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(E.ListView, {EventArgs.Empty})
+    End Sub
+
     '档案：\a.txt、\d\y.txt、\d\sub\x.txt
     Private Sub SanGe()
         XinDangAn()
@@ -44,7 +54,7 @@ Public Class Explorer1Tests
         Dim E As New Explorer1
         E.Show()
         For Each Ming As String In {"a.txt", "d"}
-            E.ListView.Items.Cast(Of ListViewItem)().First(Function(n) n.Text = Ming).Selected = True
+            XuanZhong(E, Ming)
             E.Button3.PerformClick()
         Next
         Assert.Equal({"b.txt|文件"}, LieBiao(E))
@@ -55,8 +65,15 @@ Public Class Explorer1Tests
     <Fact>
     Public Sub 改名文件和文件夹()
         SanGe()
-        GaiMing(0, "\a2.txt")
-        GaiJia("\d\", "\e\")
+        Dim E As New Explorer1
+        E.Show()
+        For Each Ming As String() In {({"a.txt", "a2.txt"}), ({"d", "e"})}
+            XuanZhong(E, Ming(0))
+            HuiDa.Enqueue(Ming(1))
+            E.Button4.PerformClick()
+        Next
+        Assert.Equal({"a2.txt|文件", "e|文件夹"}, LieBiao(E))
+        E.Dispose()
         JianCha(DuHui(), "\a2.txt", "hello a", "\e\y.txt", "y in d", "\e\sub\x.txt", "xx in sub")
     End Sub
 
@@ -100,6 +117,40 @@ Public Class Explorer1Tests
         Assert.StartsWith("错误|未知错误", JiLu()(1))
         Assert.Null(ThH)
         JianCha(DuHui(), "\a.txt", "hello a", "\t.dll", File.ReadAllText(Cheng))
+    End Sub
+
+    <Fact>
+    Public Sub 三个打开的文件关闭其一后其余仍算打开()
+        '存进档案的三个测试程序（tests/GuanLian），各自的记号文件被删除时退出
+        Dim Ji As String = Path.Combine(Path.GetTempPath(), "GuanLian")
+        If Directory.Exists(Ji) Then Directory.Delete(Ji, True)
+        Directory.CreateDirectory(Ji)
+        Dim Cheng(2) As String
+        For i As Integer = 0 To 2
+            Cheng(i) = Mu & "/p" & i & ".exe"
+            File.Copy(Application.StartupPath & "/GuanLian.exe", Cheng(i))
+        Next
+        XinDangAn()
+        DaoRu("\", Cheng)
+        Dim E As New Explorer1
+        E.Show()
+        Dim Run As New List(Of String) '记号文件，按打开的顺序
+        For i As Integer = 0 To 2
+            ShuangJi(E, "p" & i & ".exe")
+            DengDai(Function() Directory.GetFiles(Ji).Length > Run.Count)
+            Run.Add(Directory.GetFiles(Ji).Except(Run).Single())
+        Next
+        File.Delete(Run(0))
+        DengDai(Function() ThH.Count = 2)
+        ShuangJi(E, "p1.exe")
+        ShuangJi(E, "p2.exe")
+        Assert.Equal({"提示|文件已经打开！", "提示|文件已经打开！"}, JiLu().Skip(1))
+        Assert.False(CheO(0))
+        File.Delete(Run(1))
+        DengDai(Function() ThH.Count = 1)
+        File.Delete(Run(2))
+        DengDai(Function() ThH Is Nothing)
+        E.Dispose()
     End Sub
 
     <Fact>

@@ -1,4 +1,4 @@
-'Form1：启动、密码规则、完全解密
+'Form1：启动、密码规则、即时解密、完全解密
 Public Class Form1Tests
 
     <Fact>
@@ -38,6 +38,22 @@ Public Class Form1Tests
         Assert.Equal("", F.TextBox1.Text)
         Assert.True(F.Visible)
         F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub 即时解密打开文档窗口()
+        XinDangAn()
+        DaoRu("\", XieWenJian(LinShiMu(), "a.txt", "hello a"))
+        MiMa = Nothing : WenJian = Nothing
+        Dim F As New Form1
+        F.Show()
+        F.TextBox1.Text = "abcd"
+        F.Button1.PerformClick()
+        Dim E As Explorer1 = Global.加密大师_解密.My.MyProject.Forms.Explorer1
+        Assert.True(E.Visible)
+        Assert.Equal({"a.txt"}, E.ListView.Items.Cast(Of ListViewItem)().Select(Function(n) n.Text))
+        Assert.False(F.Visible)
+        E.Dispose()
     End Sub
 
     Private Function WanQuanJieMi(ByVal PasW As String) As Form1
