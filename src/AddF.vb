@@ -105,8 +105,6 @@ Z:
                 Plwj = FilesTree2(LL(Jia).Text, False)
                 For zj = 0 To Plwj.Count - 1
                     Plwj(zj) = Replace(Plwj(zj), "/", "\")
-                Next
-                For zj = 0 To Plwj.Count - 1
 Y1:
                     ' Keeps the part of the file path from the folder's own name onward, so the
                     ' folder keeps its layout in the archive. For example, with a 12-character
