@@ -50,7 +50,7 @@ Public Class AddF
     Private Sub Tia(ByVal LL As ListViewItem())
         Dim Plwj() As String
         Dim ls1 As String
-        For Jia = 0 To ListView1.Items.Count - 1
+        For Jia = 0 To LL.Count - 1
 X:
             If LL(Jia).SubItems(1).Text = "文件" Then
                 ls1 = Luu & GetM(LL(Jia).Text, "\")
@@ -131,9 +131,8 @@ Z1:
 X1:
                         Dim FileN As String = InputBox("文件：" & Plwj(zj) & " 与现有文件名重复！，请重新输入（按取消或输入控制默认为忽略）", "加密错误", GetM(Plwj(zj), "\"))
                         If FileN = Nothing Then
-                            ' This leaves only the loop over this folder's files; the remaining
-                            ' list items are still imported.
-                            Exit For
+                            ' Only this file is skipped; the folder's other files are still imported.
+                            Continue For
                         Else
                             ls1 = QuZi(Plwj(zj), GetM(Plwj(zj), "\")) & FileN
                             If CheC(ls1) = True Then

@@ -119,7 +119,21 @@ R:              Exit Sub
         Jii1()
         Exit Sub
 RR:
+        If Stin IsNot Nothing Then Stin.Close() '关闭压缩包
         MsgBox("解密时错误！错误代码：" & Err.Number & "  错误原因：" & Err.Description, MsgBoxStyle.Critical, "错误！")
+        HuiFu()
+    End Sub
+    '出错后恢复界面，窗体可以再操作、关闭
+    Private Sub HuiFu()
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf HuiFu))
+        Else
+            Me.TextBox1.Enabled = True
+            Me.PictureBox2.Visible = False '动画消失
+            Me.Button1.Enabled = True
+            Me.Button3.Enabled = True
+            Me.Label1.Visible = False '隐藏标识
+        End If
     End Sub
     '路径是否位于程序目录内
     Private Function InBase(ByVal Rel As String) As Boolean
@@ -194,6 +208,7 @@ RR:
             '创建自删除批处理
             Dim StOu As New StreamWriter(Application.StartupPath + "\" + "KillMySelf.Bat", True, System.Text.Encoding.Default)
             StOu.WriteLine("@echo off")
+            StOu.WriteLine("cd /d """ + Application.StartupPath + """") '在程序目录里运行
             StOu.WriteLine("ping -n 2 127.0.0.1") '延时
             StOu.WriteLine("del " + QuZi(Application.ExecutablePath, Application.StartupPath + "\"))
             StOu.WriteLine("del KillMySelf.Bat")

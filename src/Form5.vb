@@ -85,8 +85,9 @@ Public Class Form5
     Private Sub Form5_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Button1.Enabled = False Then
             e.Cancel = True
+        Else
+            Me.Dispose()
         End If
-        Me.Dispose()
     End Sub
     Private Function KonShu(ByVal Shu As Object()) As Boolean
         KonShu = False

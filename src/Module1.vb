@@ -40,8 +40,9 @@ Module Module1
         JiaM1 = 1
         Dim Ser() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
         For i As Integer = 0 To Ser.Count - 1
-            Ser(i) = Ser(i) * 2
-            If Ser(i) > 255 Then Ser(i) = CType(Ser(i) - 255, Byte)
+            Dim Bei As Integer = Ser(i) * 2 '按整数翻倍，超过 255 时减去 255
+            If Bei > 255 Then Bei = Bei - 255
+            Ser(i) = CType(Bei, Byte)
         Next
         Dim DuR0() As Byte
         DuR0 = File.ReadAllBytes(WenJ)
@@ -50,6 +51,7 @@ Module Module1
             WenJ1 = File.Create(Di)
         Else
             WenJ1 = File.OpenWrite(Di)
+            WenJ1.SetLength(0) '截掉原有的内容
         End If
 
         Dim j As Long
@@ -81,8 +83,9 @@ Lwr:    '如果出现错误
         JieM1 = 1
         Dim Ser() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
         For i As Integer = 0 To Ser.Count - 1
-            Ser(i) = Ser(i) * 2
-            If Ser(i) > 255 Then Ser(i) = CType(Ser(i) - 255, Byte)
+            Dim Bei As Integer = Ser(i) * 2 '按整数翻倍，超过 255 时减去 255
+            If Bei > 255 Then Bei = Bei - 255
+            Ser(i) = CType(Bei, Byte)
         Next
         Dim DuR0() As Byte
         DuR0 = File.ReadAllBytes(WenJ)
@@ -91,6 +94,7 @@ Lwr:    '如果出现错误
             WenJ1 = File.Create(Di)
         Else
             WenJ1 = File.OpenWrite(Di)
+            WenJ1.SetLength(0) '截掉原有的内容
         End If
 
         Dim J As Long
@@ -121,7 +125,7 @@ Lwr:    '如果出现错误
         JiaM2 = 1
         Dim Ser(Len(PasW) - 1) As Byte
         For i As Integer = 1 To Len(PasW)
-            Ser(i - 1) = CType(Asc(Mid(PasW, i)), Byte)
+            Ser(i - 1) = CType(Asc(Mid(PasW, i)) And 255, Byte) '双字节字符取低字节
         Next
         Dim DuR0() As Byte
         DuR0 = File.ReadAllBytes(WenJ)
@@ -130,6 +134,7 @@ Lwr:    '如果出现错误
             WenJ1 = File.Create(Di)
         Else
             WenJ1 = File.OpenWrite(Di)
+            WenJ1.SetLength(0) '截掉原有的内容
         End If
 
         Dim J As Long
@@ -159,7 +164,7 @@ Lwr:    '如果出现错误
         JieM2 = 1
         Dim Ser(Len(PasW) - 1) As Byte
         For i As Integer = 1 To Len(PasW)
-            Ser(i - 1) = CType(Asc(Mid(PasW, i)), Byte)
+            Ser(i - 1) = CType(Asc(Mid(PasW, i)) And 255, Byte) '双字节字符取低字节
         Next
         Dim DuR0() As Byte
         Dim WenJ1 As FileStream
@@ -168,6 +173,7 @@ Lwr:    '如果出现错误
             WenJ1 = File.Create(Di)
         Else
             WenJ1 = File.OpenWrite(Di)
+            WenJ1.SetLength(0) '截掉原有的内容
         End If
 
         For i As Integer = 0 To DuR0.Length - 1

@@ -4,6 +4,7 @@ Module Module2
         Dim Aa1 As Integer = InStr(ZiA, ZiB)
         Dim Aa2 As Integer = Len(ZiB)
         QuZi = Nothing
+        If Aa1 = 0 Then Return ZiA '找不到时原样返回
         For i As Integer = 1 To Aa1 - 1
             QuZi = QuZi & Mid(ZiA, i, 1)
         Next

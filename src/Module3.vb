@@ -36,7 +36,7 @@ Module Module3
             If Wen Is Nothing Then
                 Wen = DD
             Else
-                If FF.Count = 0 Then
+                If DD.Count = 0 Then
                 Else
                     Wen = HeShu(DD, Wen)
                 End If
@@ -242,8 +242,8 @@ ErrorPort:
         Dim WW As String = WenFan(Ind)
         Dim SS() As String = Split(WW, "\")
         Dim WL As String = System.IO.Path.GetTempFileName & "." & GetM(WenJian(Ind), ".")
+        Dim S As IO.FileStream = IO.File.OpenRead(Application.StartupPath & "\WenJian.SL") '先打开档案，打不开时不留下打开的临时文件
         Dim Z As New IO.FileStream(WL, IO.FileMode.Create)
-        Dim S As IO.FileStream = IO.File.OpenRead(Application.StartupPath & "\WenJian.SL")
         Dim U(CInt(SS(1)) - 1) As Byte
         S.Position = CInt(SS(0))
         S.Read(U, 0, CInt(SS(1)))
@@ -331,9 +331,9 @@ n:
     End Sub
 
     Public Sub TianJia(ByVal Wen As String, ByVal Lu As String)
+        Dim M() As Byte = IO.File.ReadAllBytes(Wen) '先读文件，读不了时档案还没打开
         Dim Q As IO.FileStream = IO.File.Open(Application.StartupPath & "\WenJian.SL", IO.FileMode.Open)
         Q.Position = Mo
-        Dim M() As Byte = IO.File.ReadAllBytes(Wen)
         Dim C() As Byte = System.Text.Encoding.Default.GetBytes(Lu)
         '文件名
         Dim N() As Byte = System.Text.Encoding.Default.GetBytes(MiMa)
@@ -573,6 +573,7 @@ n:
             W.Write(MR, 0, MR.Count)
         Next
         W.Close()
+        Z = True
         Return Z
     End Function
 

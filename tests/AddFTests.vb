@@ -23,5 +23,12 @@ Public Class AddFTests
         DaoRu("\d\", XieWenJian(LinShiMu(), "a.txt", "a two"))
         Assert.Equal("加密错误|a2.txt", JiLu()(1))
         JianCha(DuHui(), "\d\a.txt", "a one", "\d\a2.txt", "a two")
+        '文件夹里的重名文件不填新名称：只忽略这一个，其余照常导入
+        Dim Mu As String = LinShiMu()
+        XieWenJian(Mu, "d/a.txt", "a three")
+        XieWenJian(Mu, "d/sub/x.txt", "x")
+        HuiDa.Enqueue("")
+        DaoRu("\", Mu & "/d")
+        JianCha(DuHui(), "\d\a.txt", "a one", "\d\a2.txt", "a two", "\d\sub\x.txt", "x")
     End Sub
 End Class

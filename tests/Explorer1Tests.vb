@@ -81,6 +81,8 @@ Public Class Explorer1Tests
         Dim F As New Form5
         F.Show()
         F.Button1.PerformClick()
+        F.Close() '整理中不能关闭
+        Assert.False(F.IsDisposed)
         DengDai(Function() F.IsDisposed)
         Assert.Equal("完成|文件压缩完成。", JiLu().Last())
     End Sub

@@ -79,6 +79,7 @@ Public Class Form1Tests
         Assert.False(File.Exists(DangAn))
         Assert.Equal("hello a", File.ReadAllText(Application.StartupPath & "/a.txt"))
         Assert.Equal("xx in sub", File.ReadAllText(Application.StartupPath & "/d/sub/x.txt"))
+        Assert.Contains("del " & Application.ExecutablePath, File.ReadAllLines(Application.StartupPath & "/KillMySelf.Bat")) '删除程序自身
         File.Delete(Application.StartupPath & "/a.txt")
         Directory.Delete(Application.StartupPath & "/d", True)
         File.Delete(Application.StartupPath & "/KillMySelf.Bat")
@@ -91,11 +92,12 @@ Public Class Form1Tests
         JiaM(XieWenJian(Mu, "evil.txt", "evil"), Mu & "/evil.txt~~", MiMa)
         TianJia(Mu & "/evil.txt~~", "\..\evil.txt")
         Dim F As Form1 = WanQuanJieMi("abcd")
-        DengDai(Function() JiLu().Length > 0)
+        DengDai(Function() F.Button1.Enabled) '出错后界面恢复
         Assert.StartsWith("错误！|解密时错误！", JiLu()(0))
         Assert.Contains("文件路径无效：\..\evil.txt", JiLu()(0))
         Assert.False(File.Exists(Path.GetDirectoryName(Application.StartupPath) & "/evil.txt"))
         Assert.True(File.Exists(DangAn))
-        F.Dispose()
+        F.Close() '窗体能关闭
+        Assert.True(F.IsDisposed)
     End Sub
 End Class
