@@ -64,7 +64,7 @@ X:
                         TianJia((LL(Jia).Text) & "~~", ls1)
                         IO.File.Delete((LL(Jia).Text) & "~~")
                     ElseIf JieGuo = 0 Then
-                        Select Case MsgBox("文件：" & (LL(Jia).Text) & " 加密失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo, "加密错误")
+                        Select Case MsgBox("文件：" & (LL(Jia).Text) & " 加密失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.RetryCancel, "加密错误")
                             Case MsgBoxResult.Retry
                                 GoTo X
                         End Select
@@ -85,7 +85,7 @@ Z:
                             Try
                                 IO.File.Move(LL(Jia).Text, ls1)
                             Catch ex As Exception
-                                Select Case MsgBox("文件：" & (LL(Jia).Text) & " 改名失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo, "改名失败")
+                                Select Case MsgBox("文件：" & (LL(Jia).Text) & " 改名失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.RetryCancel, "改名失败")
                                     Case MsgBoxResult.Cancel
                                         Continue For
                                     Case MsgBoxResult.Retry
@@ -120,7 +120,7 @@ Z1:
                             TianJia((Plwj(zj)) & "~~", ls1)
                             IO.File.Delete(Plwj(zj) & "~~")
                         ElseIf JieGuo = 0 Then
-                            Select Case MsgBox("文件：" & Plwj(zj) & " 加密失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo, "加密错误")
+                            Select Case MsgBox("文件：" & Plwj(zj) & " 加密失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.RetryCancel, "加密错误")
                                 Case MsgBoxResult.Cancel
                                     Exit For
                                 Case MsgBoxResult.Retry
@@ -142,7 +142,7 @@ Y2:
                                 Try
                                     IO.File.Move(Plwj(zj), ls1)
                                 Catch ex As Exception
-                                    Select Case MsgBox("文件：" & (Plwj(zj)) & " 改名失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo, "改名失败")
+                                    Select Case MsgBox("文件：" & (Plwj(zj)) & " 改名失败，重试吗？", MsgBoxStyle.Question + MsgBoxStyle.RetryCancel, "改名失败")
                                         Case MsgBoxResult.Cancel
                                             Exit For
                                         Case MsgBoxResult.Retry
