@@ -170,10 +170,9 @@ Y2:
     End Sub
 
     Private Sub Jie()
-        If Me.InvokeRequired = True Then
-            Dim method As MethodInvoker = AddressOf Jie
+        If Me.InvokeRequired Then
             ' Invoke blocks the worker until the UI has been reset and the message box is closed.
-            Me.Invoke(method)
+            Me.Invoke(New MethodInvoker(AddressOf Jie))
         Else
             Me.Cursor = Cursors.Default
             Button3.Enabled = True

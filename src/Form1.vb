@@ -65,7 +65,6 @@ R:              Exit Sub
     End Sub
     '分线程
     Private Function Fee() As Boolean
-        Fee = False
         Dim Can As New Threading.Thread(AddressOf Me.FFF)
         Can.Start()
         Can.Join()

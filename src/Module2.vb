@@ -30,7 +30,6 @@ Module Module2
             C(i) = B(i - A.Count)
         Next
         HeB = C
-        C = Nothing
     End Function
 
     Public Function CheO(ByVal Ind As Integer) As Boolean

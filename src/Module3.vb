@@ -66,10 +66,7 @@ Module Module3
                 For i = A.Count To B.Count + A.Count - 1 Step 1
                     Z(i) = B(i - A.Count)
                 Next i
-                Dim SS() As String
-                SS = Z
-                Z = Nothing
-                Return SS
+                Return Z
             End If
         End If
     End Function
@@ -86,10 +83,7 @@ Module Module3
                 C(i) = A(i)
             Next i
             C(A.Count) = B
-            Dim SS() As Thread
-            SS = C
-            C = Nothing
-            Return SS
+            Return C
         End If
     End Function
 
@@ -109,10 +103,7 @@ Module Module3
                 For i = A.Count To B.Count + A.Count - 1 Step 1
                     Z(i) = B(i - A.Count)
                 Next i
-                Dim SS() As Integer
-                SS = Z
-                Z = Nothing
-                Return SS
+                Return Z
             End If
         End If
     End Function
@@ -137,7 +128,6 @@ Module Module3
     End Sub
 
     Public Function FenWen(ByVal Wen As String) As Boolean
-        Dim CC As Boolean = True
         Dim Q As IO.FileStream = IO.File.OpenRead(Wen)
         WenJian = Nothing
         WenFan = Nothing
@@ -165,11 +155,11 @@ Module Module3
             Dim CB(B - 1) As Byte
             '读一段文本
             Try
-                Q.Read(CB, 0, CInt(B))
+                Q.Read(CB, 0, B)
                 If KonShu(CB) = True Then
                     B = Q.ReadByte
                     ReDim CB(B - 1)
-                    Q.Read(CB, 0, CInt(B))
+                    Q.Read(CB, 0, B)
                     Dim WI As Integer = Encoding.Default.GetString(CB)
                     Q.Position += WI
                 Else
@@ -186,14 +176,13 @@ Module Module3
                         '密码不对或者数据破坏
                         MsgBox("密码错误，请重新输入！", MsgBoxStyle.Exclamation, "密码错误")
                         Q.Close()
-                        CC = False
-                        Return CC
+                        Return False
                     End If
                     WenJian = HeShu(WenJian, A) '得到加密的明码
                     '读内容所占区域
                     B = Q.ReadByte
                     ReDim CB(B - 1)
-                    Q.Read(CB, 0, CInt(B))
+                    Q.Read(CB, 0, B)
                     Dim WI As Integer = Encoding.Default.GetString(CB)
                     Dim A1(0) As String '各个内容所占区域开始
                     A1(0) = Q.Position & "\" & WI
@@ -215,15 +204,14 @@ Module Module3
             Dim AB() As String = Split(WenFan(WenFan.Count - 1), "\")
             Mo = CInt(AB(0)) + CInt(AB(1))
         End If
-        Return CC
+        Return True
 ErrorPort:
         MsgBox("对不起，文件格式可能有误，加密数据无法打开！！,错误代码：" & CStr(Err.Number) & " 错误原因：" & Err.Description, MsgBoxStyle.Critical, "错误")
-        CC = False
         If Q Is Nothing Then
         Else
             Q.Close()
         End If
-        Return CC
+        Return False
     End Function
 
     Private Function KonShu(ByVal Shu() As Byte) As Boolean
@@ -239,8 +227,7 @@ ErrorPort:
     End Function
 
     Public Sub DaKai(ByVal Ind As Integer)
-        Dim WW As String = WenFan(Ind)
-        Dim SS() As String = Split(WW, "\")
+        Dim SS() As String = Split(WenFan(Ind), "\")
         Dim WL As String = System.IO.Path.GetTempFileName & "." & GetM(WenJian(Ind), ".")
         Dim S As IO.FileStream = IO.File.OpenRead(Application.StartupPath & "\WenJian.SL") '先打开档案，打不开时不留下打开的临时文件
         Dim Z As New IO.FileStream(WL, IO.FileMode.Create)
@@ -250,16 +237,11 @@ ErrorPort:
         Z.Write(U, 0, U.Count)
         S.Close()
         Z.Close()
-        Dim L As Long = JieM(WL, WL, MiMa)
+        JieM(WL, WL, MiMa)
         Th = New System.Threading.Thread(AddressOf ChuCun)
-        Dim V(2) As String
+        Dim V(1) As String
         V(0) = WL
         V(1) = Ind
-        If ThH Is Nothing Then
-            V(2) = 0
-        Else
-            V(2) = ThH.Count
-        End If
         Th.Name = Ind
         ThH = HeT(ThH, Th)
         Th.Start(V)
@@ -320,8 +302,7 @@ n:
     End Sub
 
     Public Sub ShengCheng(ByVal Ind As Integer, ByVal Di As String, ByVal WW As IO.FileStream)
-        Dim F As String = WenFan(Ind)
-        Dim SS() As String = Split(F, "\")
+        Dim SS() As String = Split(WenFan(Ind), "\")
         Dim S As New IO.FileStream(Di, IO.FileMode.Create)
         Dim U(CInt(SS(1)) - 1) As Byte
         WW.Position = CInt(SS(0))
@@ -542,7 +523,6 @@ n:
     End Sub
 
     Public Function HeWen(ByVal Wen() As String, ByVal Qu As String, ByVal ShengW As String, ByVal PasW As String) As Boolean
-        Dim Z As Boolean
         Dim W As IO.FileStream = IO.File.Create(ShengW)
         W.WriteByte(0)
         W.WriteByte(0)
@@ -573,8 +553,7 @@ n:
             W.Write(MR, 0, MR.Count)
         Next
         W.Close()
-        Z = True
-        Return Z
+        Return True
     End Function
 
 End Module
