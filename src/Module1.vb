@@ -38,11 +38,11 @@ Module Module1
 
         On Error GoTo Lwr
         JiaM1 = 1
-        Dim Ser() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
-        For i As Integer = 0 To Ser.Count - 1
-            Dim Bei As Integer = Ser(i) * 2 '按整数翻倍，超过 255 时减去 255
+        Dim MiYao() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
+        For i As Integer = 0 To MiYao.Count - 1
+            Dim Bei As Integer = MiYao(i) * 2 '按整数翻倍，超过 255 时减去 255
             If Bei > 255 Then Bei = Bei - 255
-            Ser(i) = CType(Bei, Byte)
+            MiYao(i) = CType(Bei, Byte)
         Next
         Dim DuR0() As Byte
         DuR0 = File.ReadAllBytes(WenJ)
@@ -55,12 +55,12 @@ Module Module1
         End If
 
         Dim j As Long
-        Dim XourCunFu As Long
+        Dim MiWen As Long
         For i As Integer = 0 To DuR0.Length - 1
-            XourCunFu = CLng(DuR0(i)) + Ser(j)
-            If XourCunFu > 255 Then XourCunFu = XourCunFu - 256
-            WenJ1.WriteByte(CType(XourCunFu, Byte))
-            If j = Ser.Length - 1 Then
+            MiWen = CLng(DuR0(i)) + MiYao(j)
+            If MiWen > 255 Then MiWen = MiWen - 256
+            WenJ1.WriteByte(CType(MiWen, Byte))
+            If j = MiYao.Length - 1 Then
                 j = 0
             Else
                 j += 1
@@ -78,14 +78,14 @@ Lwr:    '如果出现错误
 
     Public Function JieM1(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
         On Error GoTo Lwr
-        Dim XourGy1 As Long
+        Dim MingWen As Long
 
         JieM1 = 1
-        Dim Ser() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
-        For i As Integer = 0 To Ser.Count - 1
-            Dim Bei As Integer = Ser(i) * 2 '按整数翻倍，超过 255 时减去 255
+        Dim MiYao() As Byte = System.Text.Encoding.Default.GetBytes(PasW)
+        For i As Integer = 0 To MiYao.Count - 1
+            Dim Bei As Integer = MiYao(i) * 2 '按整数翻倍，超过 255 时减去 255
             If Bei > 255 Then Bei = Bei - 255
-            Ser(i) = CType(Bei, Byte)
+            MiYao(i) = CType(Bei, Byte)
         Next
         Dim DuR0() As Byte
         DuR0 = File.ReadAllBytes(WenJ)
@@ -99,10 +99,10 @@ Lwr:    '如果出现错误
 
         Dim J As Long
         For i As Integer = 0 To DuR0.Length - 1
-            XourGy1 = CLng(DuR0(i)) - Ser(J)
-            If XourGy1 < 0 Then XourGy1 = XourGy1 + 256
-            WenJ1.WriteByte(CType(XourGy1, Byte))
-            If J = Ser.Length - 1 Then
+            MingWen = CLng(DuR0(i)) - MiYao(J)
+            If MingWen < 0 Then MingWen = MingWen + 256
+            WenJ1.WriteByte(CType(MingWen, Byte))
+            If J = MiYao.Length - 1 Then
                 J = 0
             Else
                 J += 1
@@ -121,11 +121,11 @@ Lwr:    '如果出现错误
 
     Public Function JiaM2(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
         On Error GoTo Lwr
-        Dim XourCunFu As Long
+        Dim MiWen As Long
         JiaM2 = 1
-        Dim Ser(Len(PasW) - 1) As Byte
+        Dim MiYao(Len(PasW) - 1) As Byte
         For i As Integer = 1 To Len(PasW)
-            Ser(i - 1) = CType(Asc(Mid(PasW, i)) And 255, Byte) '双字节字符取低字节
+            MiYao(i - 1) = CType(Asc(Mid(PasW, i)) And 255, Byte) '双字节字符取低字节
         Next
         Dim DuR0() As Byte
         DuR0 = File.ReadAllBytes(WenJ)
@@ -139,10 +139,10 @@ Lwr:    '如果出现错误
 
         Dim J As Long
         For i As Integer = 0 To DuR0.Length - 1
-            XourCunFu = CLng(DuR0(i)) + Ser(J)
-            If XourCunFu > 255 Then XourCunFu = XourCunFu - 256
-            WenJ1.WriteByte(CType(XourCunFu, Byte))
-            If J = Ser.Length - 1 Then
+            MiWen = CLng(DuR0(i)) + MiYao(J)
+            If MiWen > 255 Then MiWen = MiWen - 256
+            WenJ1.WriteByte(CType(MiWen, Byte))
+            If J = MiYao.Length - 1 Then
                 J = 0
             Else
                 J += 1
@@ -159,12 +159,12 @@ Lwr:    '如果出现错误
     End Function
     Public Function JieM2(ByVal WenJ As String, ByVal Di As String, ByVal PasW As String) As Long
         On Error GoTo Lwr
-        Dim XourGy1 As Long
+        Dim MingWen As Long
         Dim J As Long = 0
         JieM2 = 1
-        Dim Ser(Len(PasW) - 1) As Byte
+        Dim MiYao(Len(PasW) - 1) As Byte
         For i As Integer = 1 To Len(PasW)
-            Ser(i - 1) = CType(Asc(Mid(PasW, i)) And 255, Byte) '双字节字符取低字节
+            MiYao(i - 1) = CType(Asc(Mid(PasW, i)) And 255, Byte) '双字节字符取低字节
         Next
         Dim DuR0() As Byte
         Dim WenJ1 As FileStream
@@ -177,10 +177,10 @@ Lwr:    '如果出现错误
         End If
 
         For i As Integer = 0 To DuR0.Length - 1
-            XourGy1 = CLng(DuR0(i)) - Ser(J)
-            If XourGy1 < 0 Then XourGy1 = XourGy1 + 256
-            WenJ1.WriteByte(CType(XourGy1, Byte))
-            If J = Ser.Length - 1 Then
+            MingWen = CLng(DuR0(i)) - MiYao(J)
+            If MingWen < 0 Then MingWen = MingWen + 256
+            WenJ1.WriteByte(CType(MingWen, Byte))
+            If J = MiYao.Length - 1 Then
                 J = 0
             Else
                 J += 1
