@@ -5,7 +5,7 @@ Imports System.IO.Path
 ''' </summary>
 Public Class Form1
     Private Je As Boolean '是否下一步？
-    Private Coon As Long '线程计数器
+    Private JiShu As Long '线程计数器
     Private XianCheng() As System.Threading.Thread '线程数组
     Friend Va As Boolean '返回值
     '====================================================
@@ -65,14 +65,14 @@ R:              Exit Sub
     End Sub
     '分线程
     Private Function Fee() As Boolean
-        Dim Can As New Threading.Thread(AddressOf Me.FFF)
+        Dim Can As New Threading.Thread(AddressOf Me.DuMuLu)
         Can.Start()
         Can.Join()
         Fee = Va
     End Function
 
     '线程！
-    Private Sub FFF()
+    Private Sub DuMuLu()
         Va = FenWen(Application.StartupPath & "\" & "WenJian.SL")
     End Sub
     '线程！@
@@ -165,7 +165,7 @@ RR:
                 '初始化线程1
                 ReDim XianCheng(WenJian.Count - 1)
                 '线程计数器初始化
-                Coon = 0
+                JiShu = 0
                 '解密！
                 For I = 0 To XianCheng.Count - 1
                     Application.DoEvents() '加速！
@@ -194,7 +194,7 @@ RR:
             JieM2(Application.StartupPath & WenJian(Ind(0)), Application.StartupPath & WenJian(Ind(0)), MiMa)
         End If
         '解密！
-        If Threading.Interlocked.Increment(Coon) = XianCheng.Count Then
+        If Threading.Interlocked.Increment(JiShu) = XianCheng.Count Then
             '说明已完成
             Fin()
         End If
