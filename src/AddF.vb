@@ -21,7 +21,7 @@ Public Class AddF
         Fold1.SelectedPath = Nothing
         Fold1.Description = "添加加密文件夹"
         Fold1.ShowDialog()
-        ' An empty path means the dialog was cancelled, so nothing is added.
+        '路径为空：对话框已取消，什么也不添加
         If Fold1.SelectedPath <> Nothing Then
             Dim n As ListViewItem
             n = ListView1.Items.Add(Replace(Fold1.SelectedPath, "/", "\"))
@@ -39,11 +39,10 @@ Public Class AddF
         PictureBox1.Visible = True
         Label2.Visible = True
         For Jia = 0 To ListView1.Items.Count - 1
-            ' The items are copied into an array so the worker thread gets a fixed set of items.
+            '条目复制到数组里，导入线程处理的是固定的一组
             Plwj(Jia) = ListView1.Items.Item(Jia)
         Next
-        ' The destination prefix is read once on the UI thread, before the worker starts, so every
-        ' item in this run goes to the same place.
+        '目标文件夹在线程启动前读一次，这一次导入的条目都放到同一个地方
         Luu = My.Forms.Explorer1.ListView.Tag
         th.Start(Plwj)
     End Sub
@@ -56,9 +55,7 @@ X:
                 ls1 = Luu & GetM(LL(Jia).Text, "\")
 
                 If CheC(ls1) = True Then
-                    ' The encrypted copy is written next to the source with a "~~" suffix. Only a
-                    ' result of 1 adds it to the archive and deletes it; any other value besides 0
-                    ' skips the file silently.
+                    '加密的副本写在原文件旁边，名称后加 "~~"；结果为 1 时加入档案并删除副本
                     Dim JieGuo As Int64 = JiaM(LL(Jia).Text, LL(Jia).Text & "~~", MiMa)
                     If JieGuo = 1 Then
                         TianJia((LL(Jia).Text) & "~~", ls1)
@@ -72,8 +69,7 @@ X:
                 Else
 Y:
                     Dim FileN As String = InputBox("文件：" & (LL(Jia).Text) & " 与现有文件名重复，请重新输入（按取消或输入控制默认为忽略）！", "加密错误", GetM(LL(Jia).Text, "\"))
-                    ' In Visual Basic a string equals Nothing when it is empty, so both Cancel and
-                    ' blank input skip this file.
+                    '按取消或输入为空都忽略这个文件
                     If FileN = Nothing Then
                         Continue For
                     Else
@@ -106,10 +102,7 @@ Z:
                 For zj = 0 To Plwj.Count - 1
                     Plwj(zj) = Replace(Plwj(zj), "/", "\")
 Y1:
-                    ' Keeps the part of the file path from the folder's own name onward, so the
-                    ' folder keeps its layout in the archive. For example, with a 12-character
-                    ' folder path and a 4-character GetM result, the kept text starts at character
-                    ' 9.
+                    '从文件夹本身的名称起保留文件路径，档案里保持文件夹的结构
                     ls1 = Luu & Mid(Plwj(zj), Len(LL(Jia).Text) - Len(GetM(LL(Jia).Text, "\")) + 1)
 
 Z1:
@@ -131,7 +124,7 @@ Z1:
 X1:
                         Dim FileN As String = InputBox("文件：" & Plwj(zj) & " 与现有文件名重复！，请重新输入（按取消或输入控制默认为忽略）", "加密错误", GetM(Plwj(zj), "\"))
                         If FileN = Nothing Then
-                            ' Only this file is skipped; the folder's other files are still imported.
+                            '只忽略这一个文件，文件夹里其余的文件照常导入
                             Continue For
                         Else
                             ls1 = QuZi(Plwj(zj), GetM(Plwj(zj), "\")) & FileN
@@ -150,8 +143,7 @@ Y2:
                                     End Select
 
                                 End Try
-                                ' The renamed path replaces the entry so the archive path at Y1 is
-                                ' rebuilt from the new name.
+                                '改名后的路径代替原来的，回到 Y1 按新名称生成档案里的路径
                                 Plwj(zj) = ls1
                                 GoTo Y1
 
@@ -165,13 +157,13 @@ Y2:
                 Next
             End If
         Next
-        ' This runs on the worker thread, so Jie marshals itself onto the UI thread.
+        '在导入线程里运行，Jie 自己转到界面线程
         Jie()
     End Sub
 
     Private Sub Jie()
         If Me.InvokeRequired Then
-            ' Invoke blocks the worker until the UI has been reset and the message box is closed.
+            '界面恢复、消息框关闭之前，导入线程一直等待
             Me.Invoke(New MethodInvoker(AddressOf Jie))
         Else
             Me.Cursor = Cursors.Default
@@ -185,7 +177,7 @@ Y2:
 
     Private Function CheC(ByVal Lu As String) As Boolean
         Dim fuhe As Boolean = True
-        ' A path counts as taken only on an exact, case-sensitive match in WenJian.
+        'WenJian 里有完全相同（区分大小写）的路径时才算重复
         If WenJian IsNot Nothing AndAlso Array.IndexOf(WenJian, Lu) <> -1 Then
             fuhe = False
         End If
@@ -198,14 +190,13 @@ Y2:
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         For i = 0 To ListView1.SelectedItems.Count - 1
-            ' Each removal shrinks SelectedItems, so index 0 is always the next selected item.
+            '每删除一项 SelectedItems 就少一项，序号 0 总是下一个选中的条目
             ListView1.SelectedItems(0).Remove()
         Next
     End Sub
 
     Private Sub AddF_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is refused while an import is running, because the start button stays disabled
-        ' until Jie re-enables it.
+        '导入中不能关闭：开始按钮要等 Jie 重新启用
         If Button3.Enabled = False Then
             e.Cancel = True
         Else
